@@ -1,0 +1,29 @@
+Friend Class sound
+    Private Declare Function PlaySound Lib "winmm.dll" Alias "PlaySound" (ByVal data As Byte(), ByVal hMod As IntPtr, ByVal hwFlags As Int32) As Int32
+    Private Const SND_ASYNC As Integer = &H1
+    Private Const SND_MEMORY As Integer = &H4
+    Private Shared ClickSound As Byte()
+
+    ''' <summary>
+    ''' Reads the embedded resource "&lt;assembly name&gt;.CAMERA.WAV" once for all instances.
+    ''' </summary>
+    Shared Sub New()
+        Dim name As String
+        name = System.Reflection.Assembly.GetExecutingAssembly.GetName.Name.ToString
+        Dim wavStream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(name + ".CAMERA.WAV")
+        ReDim ClickSound(CInt(wavStream.Length))
+        wavStream.Read(ClickSound, 0, Int(CInt(wavStream.Length)))
+    End Sub
+
+    Public Sub xplay()
+        PlayWav(ClickSound)
+    End Sub
+
+    ''' <summary>
+    ''' SND_MEMORY treats the array as a complete WAV image. SND_ASYNC returns at once, so the array
+    ''' must outlive playback, which the shared field ensures.
+    ''' </summary>
+    Public Sub PlayWav(ByVal WavResource As Byte())
+        PlaySound(WavResource, IntPtr.Zero, SND_ASYNC + SND_MEMORY)
+    End Sub
+End Class
