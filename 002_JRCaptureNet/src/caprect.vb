@@ -83,6 +83,8 @@ Friend Class caprect
         End If
         neww = Math.Abs(e.X - XStart)
         newh = Math.Abs(e.Y - YStart)
+        ' A click without a drag picks no area; the overlay stays open, so a double-click cancels.
+        If neww = 0 Or newh = 0 Then Exit Sub
         ' Coordinates are relative to this borderless form, so window and client origins coincide.
         ' The cursor offsets used here are whatever the last Capture call left in the module
         ' fields.
