@@ -47,10 +47,8 @@ static int on_x_error(Display *d, XErrorEvent *e)
 
 static Display *open_display(void)
 {
-    if (!display) {
-        display = XOpenDisplay(NULL);
+    if (!display && (display = XOpenDisplay(NULL)))
         mono_error_handler = XSetErrorHandler(on_x_error);
-    }
     return display;
 }
 
@@ -236,7 +234,7 @@ int GetCursorInfo(CURSORINFO *info)
     XQueryPointer(d, DefaultRootWindow(d), &root, &child, &x, &y, &wx, &wy, &mask);
     cursor = XFixesGetCursorImage(d);
     info->flags = cursor ? 1 : 0;  /* CURSOR_SHOWING */
-    info->hCursor = cursor ? (int)(cursor->cursor_serial | 1) : 0;
+    info->hCursor = cursor ? (int)(cursor->cursor_serial | 1) : 0;  /* its serial, never 0 */
     info->ptScreenPos.x = x;
     info->ptScreenPos.y = y;
     if (cursor)

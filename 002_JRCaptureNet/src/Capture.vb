@@ -5,7 +5,7 @@
 ''' </summary>
 Public Class Capture
     Private mPicture As Image
-    Private ClickSound As New sound
+    Private mSound As New sound
 
     Public Property CaptureDelayMs() As Integer
     Public Property PlaySound() As Boolean
@@ -110,7 +110,7 @@ Public Class Capture
         End If
         mPicture = aPicture
         If PlaySound = True Then
-            ClickSound.xplay()
+            mSound.xplay()
         End If
         If CopyToClipboard = True Then
             Clipboard.SetImage(mPicture)
