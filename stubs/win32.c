@@ -29,6 +29,8 @@ typedef struct {
     uint32_t *bits;     /* BITMAP: 0xFFRRGGBB, top row first */
 } Object;
 
+#define MAX(a, b) ((a) > (b) ? (a) : (b))
+#define MIN(a, b) ((a) < (b) ? (a) : (b))
 #define MAX_OBJECTS 1024
 #define STOCK_BITMAP 1  /* the 1x1 bitmap a new memory DC holds; never deleted */
 static Object objects[MAX_OBJECTS];
@@ -331,19 +333,17 @@ int DeleteObject(int object)
 int BitBlt(int hdcDest, int xDest, int yDest, int width, int height, int hdcSrc, int xSrc, int ySrc, int rop)
 {
     Object *dc = get(hdcDest, MEMORY_DC), *src = get(hdcSrc, WINDOW_DC), *b;
-    int wx, wy, ww, wh, left, top, right, bottom;
+    int wx, wy, ww, wh, sx, sy, left, top, right, bottom;  /* sx, sy: the source corner on the root */
     XImage *image;
     if (!dc || !src || rop != 0xCC0020 || !(b = get(dc->bitmap, BITMAP)) ||
         !window_geometry(src->window, src->frame, &wx, &wy, &ww, &wh))
         return 0;
-    left = wx + (xSrc > 0 ? xSrc : 0);
-    top = wy + (ySrc > 0 ? ySrc : 0);
-    right = wx + xSrc + width < wx + ww ? wx + xSrc + width : wx + ww;
-    bottom = wy + ySrc + height < wy + wh ? wy + ySrc + height : wy + wh;
-    if (left < 0) left = 0;
-    if (top < 0) top = 0;
-    if (right > DisplayWidth(display, DefaultScreen(display))) right = DisplayWidth(display, DefaultScreen(display));
-    if (bottom > DisplayHeight(display, DefaultScreen(display))) bottom = DisplayHeight(display, DefaultScreen(display));
+    sx = wx + xSrc;
+    sy = wy + ySrc;
+    left = MAX(MAX(sx, wx), 0);
+    top = MAX(MAX(sy, wy), 0);
+    right = MIN(MIN(sx + width, wx + ww), DisplayWidth(display, DefaultScreen(display)));
+    bottom = MIN(MIN(sy + height, wy + wh), DisplayHeight(display, DefaultScreen(display)));
     if (right <= left || bottom <= top)
         return 1;
     image = XGetImage(display, DefaultRootWindow(display), left, top, right - left, bottom - top, AllPlanes, ZPixmap);
@@ -351,7 +351,7 @@ int BitBlt(int hdcDest, int xDest, int yDest, int width, int height, int hdcSrc,
         return 0;
     for (int y = top; y < bottom; y++)
         for (int x = left; x < right; x++) {
-            int bx = xDest + x - (wx + xSrc), by = yDest + y - (wy + ySrc);
+            int bx = xDest + x - sx, by = yDest + y - sy;
             if (bx >= 0 && by >= 0 && bx < b->width && by < b->height)
                 b->bits[by * b->width + bx] = 0xFF000000 | (uint32_t)XGetPixel(image, x - left, y - top);
         }
