@@ -18,6 +18,7 @@
 typedef struct { int32_t left, top, right, bottom; } RECT;
 typedef struct { int32_t x, y; } POINT;
 typedef struct { int32_t cbSize, flags, hCursor; POINT ptScreenPos; } CURSORINFO;
+typedef struct { int32_t fIcon, xHotspot, yHotspot, hbmMask, hbmColor; } ICONINFO;
 
 enum { FREE, WINDOW_DC, MEMORY_DC, BITMAP };
 typedef struct {
@@ -241,6 +242,32 @@ int GetCursorInfo(CURSORINFO *info)
     info->ptScreenPos.y = y;
     if (cursor)
         XFree(cursor);
+    return 1;
+}
+
+/* The pointer's hotspot, and new bitmaps that the caller deletes: the AND mask (white where the
+ * pointer is see-through) and the colour image. */
+int GetIconInfo(int icon, ICONINFO *info)
+{
+    Object mask = { BITMAP }, color = { BITMAP };
+    XFixesCursorImage *cursor;
+    if (!icon || !(cursor = XFixesGetCursorImage(open_display())))
+        return 0;
+    mask.width = color.width = cursor->width;
+    mask.height = color.height = cursor->height;
+    mask.bits = new_bits(cursor->width, cursor->height);
+    color.bits = new_bits(cursor->width, cursor->height);
+    for (int i = 0; mask.bits && color.bits && i < cursor->width * cursor->height; i++) {
+        color.bits[i] |= (uint32_t)cursor->pixels[i];
+        if (!(cursor->pixels[i] >> 24))
+            mask.bits[i] = 0xFFFFFFFF;
+    }
+    info->fIcon = 0;  /* a cursor */
+    info->xHotspot = cursor->xhot;
+    info->yHotspot = cursor->yhot;
+    info->hbmMask = add(mask);
+    info->hbmColor = add(color);
+    XFree(cursor);
     return 1;
 }
 

@@ -17,6 +17,13 @@ Public Class BranchTests
                                                                                   Raise(overlay, "OnDoubleClick", EventArgs.Empty)
                                                                               End Sub))
             Assert.Same(old, form.PictureBox1.Image)
+            ' The right button drags nothing, so its release must not capture either.
+            Assert.True(ClickWithOverlay(form.RectangelAreaToolStripMenuItem1, Sub(overlay)
+                                                                                  Raise(overlay, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 300, 300, 0))
+                                                                                  Raise(overlay, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 300, 300, 0))
+                                                                                  Raise(overlay, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+                                                                              End Sub))
+            Assert.Same(old, form.PictureBox1.Image)
         End Using
     End Sub
 

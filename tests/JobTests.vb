@@ -174,6 +174,8 @@ Public Class JobTests
             Dim picture As Bitmap = form.PictureBox1.Image
             ' The pointer is drawn in at (300,300) of the region, where the red window is.
             Assert.True(CountNotRed(picture, New Rectangle(300, 300, 32, 32)) > 20)
+            ' Its hotspot, not its image's corner, is on the pointer, so some of the image lies left of it.
+            Assert.True(CountNotRed(picture, New Rectangle(290, 290, 10, 20)) > 0)
             ' Mono's clipboard does not hand an image back to its own process; it only tells one is there.
             Assert.True(Clipboard.ContainsImage)
             form.TextBox1.Text = "abc"

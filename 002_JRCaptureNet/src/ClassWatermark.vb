@@ -29,7 +29,9 @@ Friend Class ClassWatermark
     ''' </summary>
     Public Sub MakeWatermark()
         ' Copy the watermark into the bitmap field variable 
-        _watermarkimage = New Bitmap(makewatermarkbitmap)
+        Using watermarkbitmap As Image = makewatermarkbitmap()
+            _watermarkimage = New Bitmap(watermarkbitmap)
+        End Using
 
         ' Copy a clone of the original image as the combined 
         _combinedimage = CType(_originalimage.Clone, Bitmap)
@@ -110,7 +112,7 @@ Friend Class ClassWatermark
         ' watermark at its measured pixel size.
         b.SetResolution(_originalimage.HorizontalResolution, _originalimage.VerticalResolution)
 
-        Using gr As Graphics = Graphics.FromImage(b)
+        Using gr As Graphics = Graphics.FromImage(b), shadowbrush As New SolidBrush(Color.FromArgb(ALPHA, 0, 0, 0)), textbrush As New SolidBrush(Color.FromArgb(ALPHA, 255, 255, 255))
             ' Clear the image to transparency 
             gr.Clear(Color.Transparent)
 
@@ -122,9 +124,9 @@ Friend Class ClassWatermark
             ' If the shadow is drawn, draw the text black, one pixel right and down 
             ' and then immediately draw it again at the original location in white 
             If _watermarkshadow Then gr.DrawString(_watermarktext, _
-                   _watermarkfont, New SolidBrush(Color.FromArgb(ALPHA, 0, 0, 0)), 1, 1)
+                   _watermarkfont, shadowbrush, 1, 1)
             gr.DrawString(_watermarktext, _
-                   _watermarkfont, New SolidBrush(Color.FromArgb(ALPHA, 255, 255, 255)), 0, 0)
+                   _watermarkfont, textbrush, 0, 0)
 
 
             '***

@@ -63,6 +63,7 @@ Module JRcapzure
     Private Declare Function GetCursorInfo Lib "User32.dll" (ByRef pCI As CursorInfo) As Integer
     Private Declare Function GetCursorPos Lib "User32.dll" (ByVal lpPoint As PointAPI) As Integer
     Private Declare Function DrawIconEx Lib "User32.dll" (ByVal hDC As Integer, ByVal xLeft As Integer, ByVal yTop As Integer, ByVal hIcon As Integer, ByVal cxWidth As Integer, ByVal cyWidth As Integer, ByVal istepIfAniCur As Integer, ByVal hbrFlickerFreeDraw As Integer, ByVal diFlags As Integer) As Integer
+    Private Declare Function GetIconInfo Lib "User32.dll" (ByVal hIcon As Integer, ByRef piconinfo As ICONINFO) As Integer
     'Constants
     Private Const CURSOR_SHOWING As Integer = &H1
     Private Const DI_NORMAL As Integer = &H3
@@ -71,6 +72,13 @@ Module JRcapzure
         Public flags As Integer
         Public hCursor As Integer
         Public ptScreenPos As PointAPI
+    End Structure
+    Private Structure ICONINFO
+        Public fIcon As Integer
+        Public xHotspot As Integer
+        Public yHotspot As Integer
+        Public hbmMask As Integer
+        Public hbmColor As Integer
     End Structure
     Private Structure PointAPI
         Public X As Integer
@@ -255,7 +263,13 @@ Module JRcapzure
             End With
             GetCursorInfo(m_CursorInfo)
             If (m_CursorInfo.flags And CURSOR_SHOWING) Then
-                DrawIconEx(hDCMemory, m_CursorInfo.ptScreenPos.X - xmouseoffs_left, m_CursorInfo.ptScreenPos.Y - xmouseoffs_top, m_CursorInfo.hCursor, 0, 0, 0, 0, DI_NORMAL)
+                ' DrawIconEx places the image's top-left corner, so the hotspot is taken off to put
+                ' the hotspot on the pointer. GetIconInfo's copies of the cursor bitmaps are deleted.
+                Dim m_IconInfo As ICONINFO
+                GetIconInfo(m_CursorInfo.hCursor, m_IconInfo)
+                DrawIconEx(hDCMemory, m_CursorInfo.ptScreenPos.X - xmouseoffs_left - m_IconInfo.xHotspot, m_CursorInfo.ptScreenPos.Y - xmouseoffs_top - m_IconInfo.yHotspot, m_CursorInfo.hCursor, 0, 0, 0, 0, DI_NORMAL)
+                DeleteObject(m_IconInfo.hbmMask)
+                DeleteObject(m_IconInfo.hbmColor)
             End If
         End If
 

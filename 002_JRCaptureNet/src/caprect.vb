@@ -66,6 +66,10 @@ Friend Class caprect
     End Sub
 
     Private Sub caprect_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+        ' Only the left button drags an area; another button's release picks none.
+        If e.Button <> System.Windows.Forms.MouseButtons.Left Then
+            Exit Sub
+        End If
         ' Hide the rubber-band box and repaint now, so its border is not in the pixels copied
         ' below.
         Me.PictureBox1.Visible = False

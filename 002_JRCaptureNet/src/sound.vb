@@ -1,8 +1,9 @@
 Friend Class sound
-    Private Declare Function PlaySound Lib "winmm.dll" Alias "PlaySound" (ByVal data As Byte(), ByVal hMod As IntPtr, ByVal hwFlags As Int32) As Int32
+    Private Declare Function PlaySound Lib "winmm.dll" Alias "PlaySound" (ByVal data As IntPtr, ByVal hMod As IntPtr, ByVal hwFlags As Int32) As Int32
     Private Const SND_ASYNC As Integer = &H1
     Private Const SND_MEMORY As Integer = &H4
     Private Shared ClickSound As Byte()
+    Private Shared Playing As System.Runtime.InteropServices.GCHandle
 
     ''' <summary>
     ''' Reads the embedded resource "&lt;assembly name&gt;.CAMERA.WAV" once for all instances.
@@ -21,9 +22,12 @@ Friend Class sound
 
     ''' <summary>
     ''' SND_MEMORY treats the array as a complete WAV image. SND_ASYNC returns at once, so the array
-    ''' must outlive playback, which the shared field ensures.
+    ''' stays pinned while it plays: until the next sound, which stops it, has started.
     ''' </summary>
     Public Sub PlayWav(ByVal WavResource As Byte())
-        PlaySound(WavResource, IntPtr.Zero, SND_ASYNC + SND_MEMORY)
+        Dim Played As System.Runtime.InteropServices.GCHandle = Playing
+        Playing = System.Runtime.InteropServices.GCHandle.Alloc(WavResource, System.Runtime.InteropServices.GCHandleType.Pinned)
+        PlaySound(Playing.AddrOfPinnedObject, IntPtr.Zero, SND_ASYNC + SND_MEMORY)
+        If Played.IsAllocated Then Played.Free()
     End Sub
 End Class
