@@ -245,28 +245,28 @@ int GetCursorInfo(CURSORINFO *info)
     return 1;
 }
 
+int CreateCompatibleBitmap(int hdc, int width, int height);
+
 /* The pointer's hotspot, and new bitmaps that the caller deletes: the AND mask (white where the
  * pointer is see-through) and the colour image. */
 int GetIconInfo(int icon, ICONINFO *info)
 {
-    Object mask = { BITMAP }, color = { BITMAP };
+    Object *mask, *color;
     XFixesCursorImage *cursor;
     if (!icon || !(cursor = XFixesGetCursorImage(open_display())))
         return 0;
-    mask.width = color.width = cursor->width;
-    mask.height = color.height = cursor->height;
-    mask.bits = new_bits(cursor->width, cursor->height);
-    color.bits = new_bits(cursor->width, cursor->height);
-    for (int i = 0; mask.bits && color.bits && i < cursor->width * cursor->height; i++) {
-        color.bits[i] |= (uint32_t)cursor->pixels[i];
-        if (!(cursor->pixels[i] >> 24))
-            mask.bits[i] = 0xFFFFFFFF;
-    }
     info->fIcon = 0;  /* a cursor */
     info->xHotspot = cursor->xhot;
     info->yHotspot = cursor->yhot;
-    info->hbmMask = add(mask);
-    info->hbmColor = add(color);
+    info->hbmMask = CreateCompatibleBitmap(0, cursor->width, cursor->height);
+    info->hbmColor = CreateCompatibleBitmap(0, cursor->width, cursor->height);
+    mask = get(info->hbmMask, BITMAP);
+    color = get(info->hbmColor, BITMAP);
+    for (int i = 0; mask && color && i < cursor->width * cursor->height; i++) {
+        color->bits[i] |= (uint32_t)cursor->pixels[i];
+        if (!(cursor->pixels[i] >> 24))
+            mask->bits[i] = 0xFFFFFFFF;
+    }
     XFree(cursor);
     return 1;
 }
