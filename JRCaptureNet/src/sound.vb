@@ -10,10 +10,10 @@ Friend Class sound
     ''' </summary>
     Shared Sub New()
         Dim name As String
-        name = System.Reflection.Assembly.GetExecutingAssembly.GetName.Name.ToString
+        name = System.Reflection.Assembly.GetExecutingAssembly.GetName.Name
         Dim wavStream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(name + ".CAMERA.WAV")
         ReDim ClickSound(CInt(wavStream.Length))
-        wavStream.Read(ClickSound, 0, Int(CInt(wavStream.Length)))
+        wavStream.Read(ClickSound, 0, CInt(wavStream.Length))
     End Sub
 
     Public Sub xplay()
