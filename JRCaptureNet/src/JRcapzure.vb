@@ -168,12 +168,12 @@ Module JRcapzure
     ''' Same rules as CaptureActiveWindow, but for the given window handle instead of the foreground
     ''' window.
     ''' </summary>
-    Public Function xCaptureByHWND(ByVal hWndActive As Long)
+    Public Function xCaptureByHWND(ByVal hWnd As Long)
         Dim r As RECT
         If x_CaptureOnlyClientArea = False Then
-            Call GetWindowRect(hWndActive, r)
+            Call GetWindowRect(hWnd, r)
         Else
-            Call GetClientRect(hWndActive, r)
+            Call GetClientRect(hWnd, r)
         End If
         If xCapture_Region = False Then  'eğer alan seçmemişse
             If Not x_CaptureOnlyClientArea Then
@@ -183,11 +183,11 @@ Module JRcapzure
                 Dim point As PointAPI
                 point.X = 0
                 point.Y = 0
-                Call ClientToScreen(hWndActive, point)
+                Call ClientToScreen(hWnd, point)
                 xmouseoffs_top = point.Y
                 xmouseoffs_left = point.X
             End If
-            Return CaptureWindow(hWndActive, x_CaptureOnlyClientArea, 0, 0, r.Right - r.Left, r.Bottom - r.Top)
+            Return CaptureWindow(hWnd, x_CaptureOnlyClientArea, 0, 0, r.Right - r.Left, r.Bottom - r.Top)
         Else
             If Not x_CaptureOnlyClientArea Then
                 xmouseoffs_top = r.Top + xCapture_Region_top
@@ -196,11 +196,11 @@ Module JRcapzure
                 Dim point As PointAPI
                 point.X = 0
                 point.Y = 0
-                Call ClientToScreen(hWndActive, point)
+                Call ClientToScreen(hWnd, point)
                 xmouseoffs_top = point.Y + xCapture_Region_top
                 xmouseoffs_left = point.X + xCapture_Region_left
             End If
-            Return CaptureWindow(hWndActive, x_CaptureOnlyClientArea, xCapture_Region_left, xCapture_Region_top, xCapture_Region_width, xCapture_Region_height)
+            Return CaptureWindow(hWnd, x_CaptureOnlyClientArea, xCapture_Region_left, xCapture_Region_top, xCapture_Region_width, xCapture_Region_height)
         End If
     End Function
     ''' <summary>
